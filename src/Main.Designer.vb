@@ -71,12 +71,18 @@ Partial Class Main
     Me.btnSave = New System.Windows.Forms.Button
     Me.btnExit = New System.Windows.Forms.Button
     Me.ProgressBar = New System.Windows.Forms.ProgressBar
+    Me.MenuStrip1 = New System.Windows.Forms.MenuStrip
+    Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+    Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+    Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+    Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
     Me.TabControl.SuspendLayout()
     Me.TabPage1.SuspendLayout()
     Me.tabCompanies.SuspendLayout()
     CType(Me.grdCompanies, System.ComponentModel.ISupportInitialize).BeginInit()
     Me.grpAddCompany.SuspendLayout()
     Me.TabPage3.SuspendLayout()
+    Me.MenuStrip1.SuspendLayout()
     Me.SuspendLayout()
     '
     'TabControl
@@ -88,11 +94,11 @@ Partial Class Main
     Me.TabControl.Controls.Add(Me.tabCompanies)
     Me.TabControl.Controls.Add(Me.TabPage3)
     Me.TabControl.HotTrack = True
-    Me.TabControl.Location = New System.Drawing.Point(0, 6)
+    Me.TabControl.Location = New System.Drawing.Point(0, 30)
     Me.TabControl.Multiline = True
     Me.TabControl.Name = "TabControl"
     Me.TabControl.SelectedIndex = 0
-    Me.TabControl.Size = New System.Drawing.Size(575, 421)
+    Me.TabControl.Size = New System.Drawing.Size(575, 397)
     Me.TabControl.TabIndex = 1
     '
     'TabPage1
@@ -590,6 +596,40 @@ Partial Class Main
     Me.ProgressBar.TabIndex = 54
     Me.ProgressBar.Visible = False
     '
+    'MenuStrip1
+    '
+    Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.HelpToolStripMenuItem})
+    Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
+    Me.MenuStrip1.Name = "MenuStrip1"
+    Me.MenuStrip1.Size = New System.Drawing.Size(576, 24)
+    Me.MenuStrip1.TabIndex = 55
+    '
+    'FileToolStripMenuItem
+    '
+    Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ExitToolStripMenuItem})
+    Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
+    Me.FileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
+    Me.FileToolStripMenuItem.Text = "&File"
+    '
+    'ExitToolStripMenuItem
+    '
+    Me.ExitToolStripMenuItem.Name = "ExitToolStripMenuItem"
+    Me.ExitToolStripMenuItem.Size = New System.Drawing.Size(92, 22)
+    Me.ExitToolStripMenuItem.Text = "E&xit"
+    '
+    'HelpToolStripMenuItem
+    '
+    Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AboutToolStripMenuItem})
+    Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
+    Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(44, 20)
+    Me.HelpToolStripMenuItem.Text = "&Help"
+    '
+    'AboutToolStripMenuItem
+    '
+    Me.AboutToolStripMenuItem.Name = "AboutToolStripMenuItem"
+    Me.AboutToolStripMenuItem.Size = New System.Drawing.Size(107, 22)
+    Me.AboutToolStripMenuItem.Text = "&About"
+    '
     'Main
     '
     Me.AcceptButton = Me.btnSave
@@ -601,6 +641,8 @@ Partial Class Main
     Me.Controls.Add(Me.btnExit)
     Me.Controls.Add(Me.btnSave)
     Me.Controls.Add(Me.TabControl)
+    Me.Controls.Add(Me.MenuStrip1)
+    Me.MainMenuStrip = Me.MenuStrip1
     Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
     Me.MinimumSize = New System.Drawing.Size(552, 477)
     Me.Name = "Main"
@@ -615,7 +657,10 @@ Partial Class Main
     Me.grpAddCompany.PerformLayout()
     Me.TabPage3.ResumeLayout(False)
     Me.TabPage3.PerformLayout()
+    Me.MenuStrip1.ResumeLayout(False)
+    Me.MenuStrip1.PerformLayout()
     Me.ResumeLayout(False)
+    Me.PerformLayout()
 
   End Sub
   Friend WithEvents TabControl As System.Windows.Forms.TabControl
@@ -669,5 +714,10 @@ Partial Class Main
   Friend WithEvents chkRounding As System.Windows.Forms.CheckBox
   Friend WithEvents ProgressBar As System.Windows.Forms.ProgressBar
   Friend WithEvents btnUpdateRatesNow As System.Windows.Forms.Button
+  Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+  Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+  Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 End Class

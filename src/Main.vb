@@ -69,11 +69,11 @@ Public Class Main
   Private CompaniesList As Collections.Hashtable
   Public Languages As Collections.Hashtable
 
-  Private Sub ExitToolStripMenuItem_Click(byVal sender As System.Object, byVal e As System.EventArgs)
+  Private Sub ExitToolStripMenuItem_Click(byVal sender As System.Object, byVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
     Close()
   End Sub
 
-  Private Sub AboutToolStripMenuItem_Click(byVal sender As System.Object, byVal e As System.EventArgs)
+  Private Sub AboutToolStripMenuItem_Click(byVal sender As System.Object, byVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
     About.ShowDialog()
   End Sub
 
@@ -387,8 +387,9 @@ Public Class Main
       Next
 
     Finally
-      If Not oRecordset Is Nothing Then
-        ' The recordset is released whether or not the listing succeeded.
+      ' The recordset is released whether or not the listing succeeded. The SAPbobsCOM stand-in's
+      ' recordset is no COM object, so there is nothing to release.
+      If Not oRecordset Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(oRecordset) Then
         System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecordset)
         oRecordset = Nothing
         GC.Collect()
@@ -536,7 +537,7 @@ Public Class Main
             IXLAREN.B1.B1.Company_Disconnect()
 
             ' The recordset is released per company, because the next row creates a new one.
-            If Not oRecordset Is Nothing Then
+            If Not oRecordset Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(oRecordset) Then
               System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecordset)
               oRecordset = Nothing
               GC.Collect()
