@@ -33,8 +33,8 @@ Module Support
   ''' <summary>Makes the test companies anew from the stand-in's schema, and no settings.</summary>
   Sub Reset()
     Registry.LocalMachine.DeleteSubKeyTree("Software\brameVik\rateClick", False)
-    Query("postgres", "Drop Database If Exists rc_test_ils")
-    Query("postgres", "Drop Database If Exists rc_test_usd")
+    Query("postgres", "Drop Database If Exists rc_test_ils With (Force)")
+    Query("postgres", "Drop Database If Exists rc_test_usd With (Force)")
     Query("postgres", "Drop Role If Exists " & Login & "; Create Role " & Login & " Login Superuser Password '" & LoginPassword & "'")
     Dim schema = File.ReadAllText(Path.Combine(TestContext.CurrentContext.TestDirectory, "../../../../../stubs/SAPbobsCOM/schema.sql"))
     For Each company In {({"rc_test_ils", "Test Israel Ltd", "ILS"}), ({"rc_test_usd", "Test US Inc", "USD"})}
