@@ -129,7 +129,7 @@ Public Class Main
       If nResult <> 0 Then
         nResult = ocompany.GetLastErrorCode()
         sCaption = ocompany.GetLastErrorDescription()
-        sMsg = String.Format(My.Resources.exCannotConnectoToCompany, cmbCompanies.SelectedItem.ToString, nResult & ": " & sCaption)
+        sMsg = String.Format(My.Resources.exCannotConnectoToCompany, cmbCompanies.Text, nResult & ": " & sCaption)
         Throw New Exception(sMsg)
       End If
 
@@ -152,7 +152,7 @@ Public Class Main
 
       '3. add it to the companies datagridview, so the user can see it
       grdCompanies.Rows.Add(1)
-      grdCompanies.Item(0, grdCompanies.RowCount - 1).Value = cmbCompanies.SelectedItem.ToString
+      grdCompanies.Item(0, grdCompanies.RowCount - 1).Value = cmbCompanies.Text
       grdCompanies.Item(1, grdCompanies.RowCount - 1).Value = txtDBName.Text
       grdCompanies.Item(2, grdCompanies.RowCount - 1).Value = txtCompanyLoginName.Text
       grdCompanies.Item(3, grdCompanies.RowCount - 1).Value = sCompanyCurrency
@@ -252,7 +252,7 @@ Public Class Main
       cmbILSRateSource.SelectedIndex = 0
       cmbRateExistsAction.SelectedIndex = 1
       txtDecimalDigits.Text = "2"
-      cmbUpDown.SelectedValue = 1
+      cmbUpDown.SelectedIndex = 1
     If regKey Is Nothing Then
       Throw New Exception(My.Resources.exSettingNotFound)
     End If
@@ -280,7 +280,7 @@ Public Class Main
 
     txtServerName.Text = regKey.GetValue("SQLServer").ToString
     txtLoginName.Text = regKey.GetValue("SQLUserName").ToString
-    txtLoginPassword.Text = regKey.GetValue("SQLPassword").ToString
+    txtLoginPassword.Text = unprotect(regKey.GetValue("SQLPassword"))
     ' "1" means trusted, which matches how Save writes it.
     useTrusted.Checked = (regKey.GetValue("SQLUseTrusted").ToString = "1")
     ' The server type is stored as the enum's integer value, which matches the Integer values
@@ -313,6 +313,7 @@ Public Class Main
     If regKey.GetValue("RateExistsAction") IsNot Nothing Then
       cmbRateExistsAction.SelectedIndex = CInt(regKey.GetValue("RateExistsAction"))
     End If
+    regKey.Close()
 
     ' Reading Companies
     RegKey_Companies = Registry.LocalMachine.OpenSubKey("Software\brameVik\rateClick\Companies", False)
@@ -333,7 +334,7 @@ Public Class Main
 
       Compay = CurrRecord.GetValue("Name").ToString
       UserName = CurrRecord.GetValue("UserName").ToString
-      Passw = CurrRecord.GetValue("Password").ToString
+      Passw = unprotect(CurrRecord.GetValue("Password"))
       LocalCurr = CurrRecord.GetValue("LocalCurr").ToString
 
       CurrRecord.Close()
@@ -345,6 +346,7 @@ Public Class Main
       grdCompanies.Item(3, grdCompanies.RowCount - 1).Value = LocalCurr
       grdCompanies.Item(4, grdCompanies.RowCount - 1).Value = Passw
     Next
+    RegKey_Companies.Close()
 
     ' This is reached only when every company record is complete.
     useTrusted_updateControls()
@@ -416,7 +418,7 @@ Public Class Main
     Dim oRecordset As SAPbobsCOM.Recordset = Nothing
     Dim oldCursor As System.Windows.Forms.Cursor = Cursor
     Dim sLanguage As String = Nothing
-    Dim OurReg, NewReg As Microsoft.Win32.RegistryKey
+    Dim OurReg As Microsoft.Win32.RegistryKey = Nothing, NewReg As Microsoft.Win32.RegistryKey
     Dim sHour As String
     Dim CultureInfo As CultureInfo
 
@@ -424,11 +426,6 @@ Public Class Main
     Try
       ' Loopback names are refused before anything is written.
       If serverNameIsLocal Then Throw New Exception("Please input the server's real name")
-
-      ' The culture name held as the language value picks the localized "user_objects" resource.
-      ' That resource is passed to every XML loader below.
-      CultureInfo = CultureInfo.GetCultureInfo(cmbLanguage.SelectedValue.ToString)
-      sLanguage = My.Resources.ResourceManager.GetString("user_objects", CultureInfo)
 
       Cursor = Cursors.WaitCursor
       btnSave.Text = My.Resources.sBtnPleaseWait
@@ -442,6 +439,11 @@ Public Class Main
       If Not IsNumeric(shour) Then Throw New Exception(My.Resources.exInvalidRunTime)
       if cmbLanguage.SelectedIndex = - 1 then Throw New Exception(My.Resources.exNoLanguageSelected)
 
+      ' The culture name held as the language value picks the localized "user_objects" resource.
+      ' That resource is passed to every XML loader below.
+      CultureInfo = CultureInfo.GetCultureInfo(cmbLanguage.SelectedValue.ToString)
+      sLanguage = My.Resources.ResourceManager.GetString("user_objects", CultureInfo)
+
       OurReg = Registry.LocalMachine.OpenSubKey("Software\brameVik\rateClick", True)
       If OurReg Is Nothing Then OurReg = Registry.LocalMachine.CreateSubKey("Software\brameVik\rateClick", RegistryKeyPermissionCheck.ReadWriteSubTree)
       OurReg.SetValue("RunTime", txtRunTime.Text)
@@ -450,7 +452,7 @@ Public Class Main
 
         OurReg.SetValue("SQLServer", txtServerName.Text)
         OurReg.SetValue("SQLUserName", txtLoginName.Text)
-        OurReg.SetValue("SQLPassword", txtLoginPassword.Text)
+        OurReg.SetValue("SQLPassword", protect(txtLoginPassword.Text))
         OurReg.SetValue("SQLUseTrusted", IIf(useTrusted.Checked, "1", "0"))
         OurReg.SetValue("SQLServerType", CInt(cmbServerType.SelectedValue))
         OurReg.SetValue("Language", CStr(cmbLanguage.SelectedValue))
@@ -461,7 +463,9 @@ Public Class Main
       ' The whole Companies subtree is rebuilt from the grid, so companies removed from the grid
       ' drop out of the registry. If an exception happens partway, only the companies written
       ' before it remain.
-      If Not OurReg.OpenSubKey("Companies\") Is Nothing Then
+      NewReg = OurReg.OpenSubKey("Companies\")
+      If Not NewReg Is Nothing Then
+        NewReg.Close()
         OurReg.DeleteSubKeyTree("Companies\")
       End If
 
@@ -481,8 +485,9 @@ Public Class Main
             NewReg = OurReg.CreateSubKey("Companies\" & sCompanyDBName )
             NewReg.SetValue("Name", grdCompanies(0, i).Value.ToString)
             NewReg.SetValue("UserName", grdCompanies(2, i).Value.ToString)
-            NewReg.SetValue("Password", grdCompanies(4, i).Value.ToString)
+            NewReg.SetValue("Password", protect(grdCompanies(4, i).Value.ToString))
             NewReg.SetValue("LocalCurr", grdCompanies(3, i).Value.ToString)
+            NewReg.Close()
 
             'create tables, fields and objects
             IXLAREN.B1.B1.Company_Connect(txtServerName.Text, useTrusted.Checked, txtLoginName.Text, txtLoginPassword.Text, grdCompanies(1, i).Value.ToString, grdCompanies(2, i).Value.ToString, grdCompanies(4, i).Value.ToString, txtLoginPassword.Text, Nothing, CType(cmbServerType.SelectedValue, SAPbobsCOM.BoDataServerTypes))
@@ -550,6 +555,10 @@ Public Class Main
     Catch ex As Exception
       MsgBox(ex.Message)
     Finally
+      ' A failure partway must not leave the company connected nor its recordset held.
+      If Not oRecordset Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(oRecordset) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecordset)
+      If IXLAREN.B1.B1.com IsNot Nothing Then IXLAREN.B1.B1.Company_Disconnect()
+      If OurReg IsNot Nothing Then OurReg.Close()
       btnSave.Text = My.Resources.sBtnSaveSettings
       btnSave.Enabled = True
       Cursor = oldCursor

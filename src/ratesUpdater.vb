@@ -42,7 +42,7 @@ Public Class ratesUpdater
     Next
     Server = regKey.GetValue("SQLServer").ToString
     DbUserName = regKey.GetValue("SQLUserName").ToString
-    DbPassword = regKey.GetValue("SQLPassword").ToString
+    DbPassword = unprotect(regKey.GetValue("SQLPassword"))
     UseTrusted = (regKey.GetValue("SQLUseTrusted").ToString = "1")
     ServerType = CType(CInt(regKey.GetValue("SQLServerType")), SAPbobsCOM.BoDataServerTypes)
     ILSRateSource = CInt(regKey.GetValue("ILSRateSource", 0))
@@ -62,9 +62,11 @@ Public Class ratesUpdater
       For Each name In {"UserName", "Password", "LocalCurr"}
         If record.GetValue(name) Is Nothing Then Throw New Exception(My.Resources.exCorruptSettings)
       Next
-      Companies.Add({database, record.GetValue("UserName").ToString, record.GetValue("Password").ToString, record.GetValue("LocalCurr").ToString})
+      Companies.Add({database, record.GetValue("UserName").ToString, unprotect(record.GetValue("Password")), record.GetValue("LocalCurr").ToString})
       record.Close()
     Next
+    companiesKey.Close()
+    regKey.Close()
   End Sub
 
   Public Sub updateAllRatesInAllCompanies()

@@ -40,6 +40,7 @@ Public Class MainTests
     Assert.That(form.cmbLanguage.Text, [Is].EqualTo("English"))
     Assert.That(form.cmbILSRateSource.SelectedIndex, [Is].EqualTo(0))
     Assert.That(form.cmbRateExistsAction.Text, [Is].EqualTo("Overwrite with new rate"))
+    Assert.That(form.cmbUpDown.Text, [Is].EqualTo("Down"))
     form.Close()
   End Sub
 
@@ -95,6 +96,8 @@ Public Class MainTests
   Public Sub AddAndRemoveCompanies()
     Dim form = OpenMain()
     Connect(form)
+    form.Button2.PerformClick()
+    Assert.That(Answering(Sub() form.btnAddCompany.PerformClick()), [Is].EqualTo({String.Format(Res.exCannotConnectoToCompany, "", "-2: Company database  not found")}))
     Dim messages = AddCompany(form, "Test US Inc (rc_test_usd)", "wrong")
     Assert.That(messages, [Is].EqualTo({String.Format(Res.exCannotConnectoToCompany, "Test US Inc (rc_test_usd)", "-3: Wrong user name or password for company rc_test_usd")}))
     Assert.That(form.grdCompanies.RowCount, [Is].EqualTo(0))
@@ -134,6 +137,9 @@ Public Class MainTests
     Dim settings = Registry.LocalMachine.OpenSubKey("Software\brameVik\rateClick")
     Assert.That(settings.GetValue("SQLServer"), [Is].EqualTo(Server))
     Assert.That(settings.OpenSubKey("Companies\rc_test_usd").GetValue("LocalCurr"), [Is].EqualTo("USD"))
+    For Each stored In {settings.GetValue("SQLPassword"), settings.OpenSubKey("Companies\rc_test_usd").GetValue("Password")}
+      Assert.That(Text.Encoding.UTF8.GetString(CType(stored, Byte())), Does.Not.Contain(LoginPassword).And.Not.Contain("secret"))
+    Next
 
     Dim messages As List(Of String) = Nothing
     Dim reopened = OpenMain(messages)
