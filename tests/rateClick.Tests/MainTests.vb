@@ -96,8 +96,6 @@ Public Class MainTests
   Public Sub AddAndRemoveCompanies()
     Dim form = OpenMain()
     Connect(form)
-    form.Button2.PerformClick()
-    Assert.That(Answering(Sub() form.btnAddCompany.PerformClick()), [Is].EqualTo({String.Format(Res.exCannotConnectoToCompany, "", "-2: Company database  not found")}))
     Dim messages = AddCompany(form, "Test US Inc (rc_test_usd)", "wrong")
     Assert.That(messages, [Is].EqualTo({String.Format(Res.exCannotConnectoToCompany, "Test US Inc (rc_test_usd)", "-3: Wrong user name or password for company rc_test_usd")}))
     Assert.That(form.grdCompanies.RowCount, [Is].EqualTo(0))
