@@ -15,7 +15,7 @@ Namespace Global.IXLAREN.B1
     Private Const errAlreadyExists As Integer = -4
 
     Public Sub Company_Connect(ByVal Server As String, ByVal UseTrusted As Boolean, ByVal DbUserName As String, ByVal DbPassword As String, ByVal CompanyDB As String, ByVal UserName As String, ByVal Password As String, ByVal Argument8 As String, ByVal Argument9 As Object, ByVal DbServerType As SAPbobsCOM.BoDataServerTypes)
-      If com IsNot Nothing Then com.Disconnect()
+      Company_Disconnect()
       com = New SAPbobsCOM.Company
       com.Server = Server
       com.UseTrusted = UseTrusted
@@ -29,7 +29,7 @@ Namespace Global.IXLAREN.B1
     End Sub
 
     Public Sub Company_Disconnect()
-      com.Disconnect()
+      If com IsNot Nothing Then com.Disconnect()
     End Sub
 
     Public Function userTables_loadFromXml(ByVal Xml As String, ByVal Argument2 As Object) As List(Of SAPbobsCOM.UserTablesMD)

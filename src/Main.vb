@@ -557,7 +557,7 @@ Public Class Main
     Finally
       ' A failure partway must not leave the company connected nor its recordset held.
       If Not oRecordset Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(oRecordset) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oRecordset)
-      If IXLAREN.B1.B1.com IsNot Nothing Then IXLAREN.B1.B1.Company_Disconnect()
+      IXLAREN.B1.B1.Company_Disconnect()
       If OurReg IsNot Nothing Then OurReg.Close()
       btnSave.Text = My.Resources.sBtnSaveSettings
       btnSave.Enabled = True
