@@ -567,9 +567,9 @@ Public Class Main
   End Sub
 
   ''' <summary>
-  ''' This handles TextChanged, so it runs on every edit and also when saved settings fill the box.
+  ''' This runs on every edit and also when saved settings fill the box.
   ''' </summary>
-  Private Sub txtServerName_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtServerName.TextChanged
+  Private Sub txtServerName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtServerName.TextChanged
     If serverNameIsLocal() Then
       MsgBox("Please input the server's real name")
     End If
