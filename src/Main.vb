@@ -245,7 +245,6 @@ Public Class Main
     ' Defaults are set before the checks. When settings are missing, the form still shows usable
     ' values after the exception.
     Dim regKey As Microsoft.Win32.RegistryKey = Registry.LocalMachine.OpenSubKey("Software\brameVik\rateClick", False)
-    '1
     txtRunTime.Text = "01:00"
       cmbNoRateAction.SelectedIndex = 0
       cmbLanguage.SelectedValue = "en-US"
@@ -256,23 +255,18 @@ Public Class Main
     If regKey Is Nothing Then
       Throw New Exception(My.Resources.exSettingNotFound)
     End If
-    '2
     If regKey.GetValue("SQLServerType") Is Nothing Then
       Throw New Exception(My.Resources.exSettingNotFound)
     End If
-    '2
     If regKey.GetValue("SQLServer") Is Nothing Then
       Throw New Exception(My.Resources.exSettingNotFound)
     End If
-    '3
     If regKey.GetValue("SQLUserName") Is Nothing Then
       Throw New Exception(My.Resources.exSettingNotFound)
     End If
-    '4
     If regKey.GetValue("SQLPassword") Is Nothing Then
       Throw New Exception(My.Resources.exSettingNotFound)
     End If
-    '5
     If regKey.GetValue("SQLUseTrusted") Is Nothing Then
       Throw New Exception(My.Resources.exSettingNotFound)
     End If
