@@ -88,10 +88,7 @@ Public Class Main
 
   Private Sub cmbCompanies_SelectedIndexChanged(byVal sender As System.Object, byVal e As System.EventArgs) _
       Handles cmbCompanies.SelectedIndexChanged
-    Dim sText As String
-
-    sText = cmbCompanies.SelectedItem.ToString
-    txtDBName.Text = CompaniesList.Item(sText).ToString
+    txtDBName.Text = CompaniesList.Item(cmbCompanies.SelectedItem.ToString).ToString
   End Sub
 
   Private Sub btnAddCompany_Click(byVal sender As System.Object, byVal e As System.EventArgs) _
@@ -299,7 +296,7 @@ Public Class Main
       chkRounding.Checked = CInt(regKey.GetValue("roundExists")) = 1
     End If
     If regKey.GetValue("roundType") IsNot Nothing Then
-      cmbUpDown.SelectedIndex = CInt(regKey.GetValue("roundType").ToString)
+      cmbUpDown.SelectedIndex = CInt(regKey.GetValue("roundType"))
     End If
     If regKey.GetValue("roundDigits") IsNot Nothing Then
       txtDecimalDigits.Text = regKey.GetValue("roundDigits").ToString
