@@ -98,7 +98,7 @@ Public Class Main
     Dim sLocalCurrency As String
 
     Dim nResult As Integer
-    Dim sCaption, sMsg As String
+    Dim sDescription, sMsg As String
 
     Dim oldCursor As System.Windows.Forms.Cursor = Cursor
     Try
@@ -125,8 +125,8 @@ Public Class Main
       nResult = ocompany.Connect()
       If nResult <> 0 Then
         nResult = ocompany.GetLastErrorCode()
-        sCaption = ocompany.GetLastErrorDescription()
-        sMsg = String.Format(My.Resources.exCannotConnectoToCompany, cmbCompanies.Text, nResult & ": " & sCaption)
+        sDescription = ocompany.GetLastErrorDescription()
+        sMsg = String.Format(My.Resources.exCannotConnectoToCompany, cmbCompanies.Text, nResult & ": " & sDescription)
         Throw New Exception(sMsg)
       End If
 
@@ -233,7 +233,7 @@ Public Class Main
   End Sub
 
   Private Sub Handle_Reading_Settings
-    Dim Compay, UserName, Passw, LocalCurr, CurrSubKey As String
+    Dim CompanyName, UserName, Passw, LocalCurr, CurrSubKey As String
     Dim CurrRecord As RegistryKey
     Dim CurrArray As String()
     Dim RegKey_Companies As RegistryKey
@@ -323,7 +323,7 @@ Public Class Main
       If CurrRecord.GetValue("LocalCurr") Is Nothing Then Throw New Exception(My.Resources.exCorruptSettings)
       If CurrRecord.GetValue("Name") Is Nothing Then Throw New Exception(My.Resources.exCorruptSettings)
 
-      Compay = CurrRecord.GetValue("Name").ToString
+      CompanyName = CurrRecord.GetValue("Name").ToString
       UserName = CurrRecord.GetValue("UserName").ToString
       Passw = unprotect(CurrRecord.GetValue("Password"))
       LocalCurr = CurrRecord.GetValue("LocalCurr").ToString
@@ -331,7 +331,7 @@ Public Class Main
       CurrRecord.Close()
                                     
       grdCompanies.Rows.Add(1)
-      grdCompanies.Item(0, grdCompanies.RowCount - 1).Value = Compay
+      grdCompanies.Item(0, grdCompanies.RowCount - 1).Value = CompanyName
       grdCompanies.Item(1, grdCompanies.RowCount - 1).Value = CurrSubKey
       grdCompanies.Item(2, grdCompanies.RowCount - 1).Value = UserName
       grdCompanies.Item(3, grdCompanies.RowCount - 1).Value = LocalCurr
