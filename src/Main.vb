@@ -126,7 +126,7 @@ Public Class Main
       If nResult <> 0 Then
         nResult = ocompany.GetLastErrorCode()
         sDescription = ocompany.GetLastErrorDescription()
-        sMsg = String.Format(My.Resources.exCannotConnectoToCompany, cmbCompanies.Text, nResult & ": " & sDescription)
+        sMsg = String.Format(My.Resources.exCannotConnectToCompany, cmbCompanies.Text, nResult & ": " & sDescription)
         Throw New Exception(sMsg)
       End If
 

@@ -49,9 +49,9 @@ Namespace My.Resources
       End Get
     End Property
 
-    Friend ReadOnly Property exCannotConnectoToCompany() As String
+    Friend ReadOnly Property exCannotConnectToCompany() As String
       Get
-        Return ResourceManager.GetString("exCannotConnectoToCompany", resourceCulture)
+        Return ResourceManager.GetString("exCannotConnectToCompany", resourceCulture)
       End Get
     End Property
 

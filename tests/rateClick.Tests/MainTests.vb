@@ -97,7 +97,7 @@ Public Class MainTests
     Dim form = OpenMain()
     Connect(form)
     Dim messages = AddCompany(form, "Test US Inc (rc_test_usd)", "wrong")
-    Assert.That(messages, [Is].EqualTo({String.Format(Res.exCannotConnectoToCompany, "Test US Inc (rc_test_usd)", "-3: Wrong user name or password for company rc_test_usd")}))
+    Assert.That(messages, [Is].EqualTo({String.Format(Res.exCannotConnectToCompany, "Test US Inc (rc_test_usd)", "-3: Wrong user name or password for company rc_test_usd")}))
     Assert.That(form.grdCompanies.RowCount, [Is].EqualTo(0))
     Assert.That(form.txtDBName.Text, [Is].EqualTo("rc_test_usd"))
     Assert.That(AddCompany(form, "Test US Inc (rc_test_usd)", "secret"), [Is].Empty)
