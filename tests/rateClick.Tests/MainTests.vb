@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 Imports NUnit.Framework
 Imports Res = rateClick.My.Resources.Resources
 
-''' <summary>The jobs of the configuration window, used as a person would.</summary>
+''' <summary>The configuration window, used as a person would.</summary>
 <TestFixture>
 Public Class MainTests
   <SetUp>
